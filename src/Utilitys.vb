@@ -334,7 +334,7 @@ Public Class Utilitys
             strMonthTitle = "เดือน:"
             strYear = "ปี:"
         Else
-            strMonth = "January,Febauary,March,April,May,June,July,August,September,October,November,December"
+            strMonth = "January,February,March,April,May,June,July,August,September,October,November,December"
             strDay = "Day:"
             strMonthTitle = "Month:"
             strYear = "Year:"
@@ -459,7 +459,7 @@ Public Class Utilitys
             strMonthTitle = "เดือน:"
             strYear = "ปี:"
         Else
-            strMonth = "January,Febauary,March,April,May,June,July,August,September,October,November,December"
+            strMonth = "January,February,March,April,May,June,July,August,September,October,November,December"
             strDay = "Day:"
             strMonthTitle = "Month:"
             strYear = "Year:"
@@ -568,11 +568,11 @@ Public Class Utilitys
         Dim strHour As String
         Dim strMinuteTitle As String
         If (LangIDValue = 2) Then
-            strMinute = "00,05,10,15,25,30,35,40,45,50,55,60"
+            strMinute = "00,05,10,15,20,25,30,35,40,45,50,55,60"
             strHour = "ชั่วโมง:"
             strMinuteTitle = "นาที:"
         Else
-            strMinute = "00,05,10,15,25,30,35,40,45,50,55,60"
+            strMinute = "00,05,10,15,20,25,30,35,40,45,50,55,60"
             strHour = "HH:"
             strMinuteTitle = "mm:"
         End If
@@ -599,7 +599,7 @@ Public Class Utilitys
             strDefault & " " & strPostBack & "><option value="""">" & strMinuteTitle
             For i As Integer = 1 To strMinutes.Length
                 strHTML &= "<option value=""" & strMinutes(i - 1) & """"
-                If (SelMinute = i) Then
+                If (SelMinute = CInt(strMinutes(i - 1))) Then
                     strHTML &= " selected"
                 End If
                 strHTML &= ">" & strMinutes(i - 1)
@@ -790,7 +790,7 @@ Public Class Utilitys
         If (dtData.Rows.Count > 0) Then
             For i As Integer = 0 To dtData.Rows.Count - 1
                 strHTML += "<option value=""" & dtData.Rows(i).Item(ColumnValue) & """"
-                If (SelectValue = i) Then
+                If (SelectValue = dtData.Rows(i).Item(ColumnValue)) Then
                     strHTML += " selected"
                 End If
                 If (IsDBNull(dtData.Rows(i).Item(ColumnText)) = False) Then
