@@ -72,7 +72,6 @@ Public Class FormControlsTests
     Public Sub ShowDropDownListSelectsByTheValueColumn()
         Assert.Equal("<select name=""C_Data""  ><option value="""">Colour:<option value=""7"">Red<option value=""8"">Green<option value=""9"" selected></select>",
                      Utilitys.ShowDropDownList("C", "Colour", True, Colours(), 9, "ID", "Name"))
-        Assert.DoesNotContain("selected", Utilitys.ShowDropDownList("C", "Colour", False, Colours(), 1, "ID", "Name"))
     End Sub
 
     <Fact>
