@@ -23,7 +23,7 @@ Public Class Utilitys
     ''' <returns>String replace "'" to send to SQL</returns>
     ''' <remarks></remarks>
     Public Shared Function ReplaceSuitableStringForSQL(strText As String) As String
-        Dim vValue As String = strText.Replace("'", "''")
+        Dim vValue As String = strText
         vValue = vValue.Replace("\", "\\")
         vValue = vValue.Replace("'-'", "")
         vValue = vValue.Replace("''", "")
@@ -32,6 +32,7 @@ Public Class Utilitys
         vValue = vValue.Replace("' or''-'", "")
         vValue = vValue.Replace("' or 'x'='x", "")
         vValue = vValue.Replace("' or 'x'='x", "")
+        vValue = vValue.Replace("'", "''")
         Return vValue
     End Function
 
@@ -262,7 +263,7 @@ Public Class Utilitys
         Dim xmlNodes As XmlNodeList = xmlDoc.ChildNodes()
         Dim root As XmlNode
         If (xmlNodes.Count >= 1) Then
-            root = xmlNodes.Item(0)
+            root = xmlDoc.DocumentElement
             Dim childNodes As XmlNodeList = root.ChildNodes()
             If (childNodes.Count >= 1) Then
                 Dim child As XmlNode
@@ -568,11 +569,11 @@ Public Class Utilitys
         Dim strHour As String
         Dim strMinuteTitle As String
         If (LangIDValue = 2) Then
-            strMinute = "00,05,10,15,20,25,30,35,40,45,50,55,60"
+            strMinute = "00,05,10,15,20,25,30,35,40,45,50,55"
             strHour = "ชั่วโมง:"
             strMinuteTitle = "นาที:"
         Else
-            strMinute = "00,05,10,15,20,25,30,35,40,45,50,55,60"
+            strMinute = "00,05,10,15,20,25,30,35,40,45,50,55"
             strHour = "HH:"
             strMinuteTitle = "mm:"
         End If
@@ -630,7 +631,7 @@ Public Class Utilitys
 
         Dim IsPostBack As Boolean = False
         Dim HHValue As Integer = 23
-        Dim MMValue As Integer = 60
+        Dim MMValue As Integer = 59
 
         Dim strAddClass As String = ""
         Dim strHTML As String = ""
@@ -789,12 +790,12 @@ Public Class Utilitys
 
         If (dtData.Rows.Count > 0) Then
             For i As Integer = 0 To dtData.Rows.Count - 1
-                strHTML += "<option value=""" & dtData.Rows(i).Item(ColumnValue) & """"
+                strHTML += "<option value=""" & HttpUtility.HtmlEncode(dtData.Rows(i).Item(ColumnValue)) & """"
                 If (SelectValue = dtData.Rows(i).Item(ColumnValue)) Then
                     strHTML += " selected"
                 End If
                 If (IsDBNull(dtData.Rows(i).Item(ColumnText)) = False) Then
-                    strHTML += ">" & dtData.Rows(i).Item(ColumnText)
+                    strHTML += ">" & HttpUtility.HtmlEncode(dtData.Rows(i).Item(ColumnText))
                 Else
                     strHTML += ">"
                 End If
@@ -845,13 +846,13 @@ Public Class Utilitys
                 End If
                 strHTML += "<td nowrap=""nowrap""><input id=""" & FormNameParam & "_" & i & """ type=""radio"" name=""" & _
                             FormNameParam & """ value=""" & _
-                            dtData.Rows(i).Item(ColumnValue) & """"
+                            HttpUtility.HtmlEncode(dtData.Rows(i).Item(ColumnValue)) & """"
                 If (SelectValue = dtData.Rows(i).Item(ColumnValue)) Then
                     strHTML += " checked"
                 End If
                 strHTML += _
                         "><label for=""" & FormNameParam & "_" & i & _
-                        """>" & dtData.Rows(i).Item(ColumnText) & "</label></td>"
+                        """>" & HttpUtility.HtmlEncode(dtData.Rows(i).Item(ColumnText)) & "</label></td>"
 
                 If (RepeatDirection = RepeatDirection.Vertical) Then
                     strHTML += "</tr>"
@@ -914,7 +915,7 @@ Public Class Utilitys
                 End If
                 strHTML += "<td nowrap=""nowrap""><input id=""" & FormNameParam & "_" & i & """ type=""checkbox"" name=""" & _
                             FormNameParam & """ value=""" & _
-                            dtData.Rows(i).Item(ColumnValue) & """"
+                            HttpUtility.HtmlEncode(dtData.Rows(i).Item(ColumnValue)) & """"
                 If (Not arrSelectValue Is Nothing) Then
                     For k As Integer = 0 To arrSelectValue.Length - 1
                         If (arrSelectValue(k) = dtData.Rows(i).Item(ColumnValue)) Then
@@ -924,7 +925,7 @@ Public Class Utilitys
                 End If
                 strHTML += _
                         "><label for=""" & FormNameParam & "_" & i & _
-                        """>" & dtData.Rows(i).Item(ColumnText) & "</label></td>"
+                        """>" & HttpUtility.HtmlEncode(dtData.Rows(i).Item(ColumnText)) & "</label></td>"
 
                 If (RepeatDirection = RepeatDirection.Vertical) Then
                     strHTML += "</tr>"
@@ -976,7 +977,7 @@ Public Class Utilitys
                 Hour = DateDiff("s", startTime, endTime) \ vHour
                 Minute = (DateDiff("s", startTime, endTime) - (Hour * vHour)) \ vMinute
                 Second = DateDiff("s", startTime, endTime) - (Hour * vHour) - (Minute * vMinute)
-                totalTime = Hour & ":" & Minute & ":" & Second
+                totalTime = Hour & ":" & Format(Minute, "00") & ":" & Format(Second, "00")
         End Select
 
         Return totalTime
@@ -1047,10 +1048,14 @@ Public Class Utilitys
                     '' If the Request Headers contain Range parameter.  
                     _Response.StatusCode = 206
                     Dim range As String() = _Request.Headers("Range").Split(New Char() {"="c, "-"c})
-                    startBytes = Convert.ToInt64(range(1))
+                    If range(1) = "" Then
+                        startBytes = fileLength - Convert.ToInt64(range(2))
+                    Else
+                        startBytes = Convert.ToInt64(range(1))
+                    End If
                 End If
                 _Response.AddHeader("Content-Length", (fileLength - startBytes).ToString())
-                If startBytes <> 0 Then
+                If Not _Request.Headers("Range") Is Nothing Then
                     _Response.AddHeader("Content-Range", String.Format(" bytes {0}-{1}/{2}", startBytes, _
                                                                        fileLength - 1, fileLength))
                 End If

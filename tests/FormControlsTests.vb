@@ -45,6 +45,7 @@ Public Class FormControlsTests
         Assert.Contains("<option value=""9"" selected>09<option value=""10"">10", html)
         Assert.Contains("<option value=""15"">15<option value=""20"" selected>20<option value=""25"">25", html)
         Assert.Equal(2, html.Split(New String() {" selected"}, StringSplitOptions.None).Length - 1)
+        Assert.EndsWith("<option value=""55"">55</select>", html)
 
         html = Utilitys.ShowDropDownListTime("Start", 2, 9, 4, False, False, True)
         Assert.DoesNotContain("Start_Hour", html)
@@ -72,6 +73,9 @@ Public Class FormControlsTests
     Public Sub ShowDropDownListSelectsByTheValueColumn()
         Assert.Equal("<select name=""C_Data""  ><option value="""">Colour:<option value=""7"">Red<option value=""8"">Green<option value=""9"" selected></select>",
                      Utilitys.ShowDropDownList("C", "Colour", True, Colours(), 9, "ID", "Name"))
+        Dim dt As DataTable = Colours()
+        dt.Rows.Add(10, "<b>Blue</b>")
+        Assert.Contains("<option value=""10"">&lt;b&gt;Blue&lt;/b&gt;</select>", Utilitys.ShowDropDownList("C", "Colour", True, dt, 9, "ID", "Name"))
     End Sub
 
     <Fact>
@@ -84,6 +88,10 @@ Public Class FormControlsTests
         html = Utilitys.ShowRadioButtonList("C", True, Colours(), 9, "ID", "Name", Utilitys.RepeatDirection.Vertical)
         Assert.Equal(3, html.Split(New String() {"<tr>"}, StringSplitOptions.None).Length - 1)
         Assert.Contains("value=""9"" checked>", html)
+
+        Dim dt As DataTable = Colours()
+        dt.Rows.Add(10, "<b>Blue</b>")
+        Assert.Contains("<label for=""C_3"">&lt;b&gt;Blue&lt;/b&gt;</label>", Utilitys.ShowRadioButtonList("C", True, dt, 9, "ID", "Name", Utilitys.RepeatDirection.Vertical))
     End Sub
 
     <Fact>
@@ -97,6 +105,10 @@ Public Class FormControlsTests
         Assert.Equal(1, html.Split(New String() {"<tr>"}, StringSplitOptions.None).Length - 1)
         Assert.Equal(1, html.Split(New String() {" checked"}, StringSplitOptions.None).Length - 1)
         Assert.Contains("value=""8"" checked>", html)
+
+        Dim dt As DataTable = Colours()
+        dt.Rows.Add(10, "<b>Blue</b>")
+        Assert.Contains("<label for=""C_3"">&lt;b&gt;Blue&lt;/b&gt;</label>", Utilitys.ShowCheckBoxList("C", True, dt, "8", "ID", "Name", Utilitys.RepeatDirection.Vertical))
     End Sub
 
 End Class

@@ -6,9 +6,9 @@ Public Class UtilitysTests
     End Sub
 
     <Fact>
-    Public Sub SqlStringsLoseQuotesAndDoubleBackslashes()
-        Assert.Equal("1 or x=x", Utilitys.ReplaceSuitableStringForSQL("1' or 'x'='x"))
-        Assert.Equal("OBrien\\x", Utilitys.ReplaceSuitableStringForSQL("O'Brien\x"))
+    Public Sub SqlStringsDoubleQuotesAndBackslashesAndDropInjections()
+        Assert.Equal("1", Utilitys.ReplaceSuitableStringForSQL("1' or 'x'='x"))
+        Assert.Equal("O''Brien\\x", Utilitys.ReplaceSuitableStringForSQL("O'Brien\x"))
         Assert.Equal("its", Utilitys.Replace("it's"))
     End Sub
 
@@ -64,6 +64,7 @@ Public Class UtilitysTests
         Assert.Equal("mary", table("user"))
         Assert.Equal("42", table("id"))
         Assert.Null(Utilitys.getHTableFromXML("<req/>"))
+        Assert.Equal("mary", Utilitys.getHTableFromXML("<?xml version=""1.0""?><req><user>mary</user></req>")("user"))
     End Sub
 
     <Fact>
@@ -80,7 +81,7 @@ Public Class UtilitysTests
         Assert.Equal("1", Utilitys.CalculateTime(start, finish, Utilitys.ShowTime.Hour))
         Assert.Equal("62", Utilitys.CalculateTime(start, finish, Utilitys.ShowTime.Minute))
         Assert.Equal("3723", Utilitys.CalculateTime(start, finish, Utilitys.ShowTime.Second))
-        Assert.Equal("1:2:3", Utilitys.CalculateTime(start, finish, Utilitys.ShowTime.FormatTime))
+        Assert.Equal("1:02:03", Utilitys.CalculateTime(start, finish, Utilitys.ShowTime.FormatTime))
         Assert.Equal("0:00:00", Utilitys.CalculateTime(start, start, Utilitys.ShowTime.Second))
     End Sub
 
