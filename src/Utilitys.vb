@@ -217,7 +217,6 @@ Public Class Utilitys
                 resultText = "Error,Subject of email is blank"
                 Return False
             End If
-            Dim strSuccessMsg As String = ""
             If Trim(EmailFrom) <> "" And Trim(EmailTo) <> "" Then
                 mmail.From = EmailFrom
                 mmail.To = EmailTo
@@ -371,7 +370,6 @@ Public Class Utilitys
         End If
 
         Dim provider As CultureInfo = CultureInfo.InvariantCulture
-        Dim dateFormat As Date = Now()
         If (StYear = 0) Then
             StYear = CInt(System.DateTime.Now.ToString("yyyy", provider)) - 100
         ElseIf (StYear > 0) Then
@@ -495,7 +493,6 @@ Public Class Utilitys
         End If
 
         Dim provider As CultureInfo = CultureInfo.InvariantCulture
-        Dim dateFormat As Date = Now()
         If (StYear = 0) Then
             StYear = CInt(System.DateTime.Now.ToString("yyyy", provider)) - 100
         ElseIf (StYear > 0) Then
@@ -635,7 +632,6 @@ Public Class Utilitys
 
         Dim strAddClass As String = ""
         Dim strHTML As String = ""
-        Dim strMinutes(11) As String
 
         Dim strDefault As String = ""
         If (VisibleValue = False) Then
@@ -652,11 +648,9 @@ Public Class Utilitys
             strAddClass &= " Class=""" & CSSClass & """"
         End If
 
-        Dim strMinute As String
         Dim strHour As String
         Dim strMinuteTitle As String
         If (LangIDValue = 2) Then
-            strMinute = "00,05,10,15,25,30,35,40,45,50,55,60"
             strHour = "ชั่วโมง:"
             strMinuteTitle = "นาที:"
         Else
@@ -956,16 +950,11 @@ Public Class Utilitys
         Dim vMinute As Integer = 60
         Dim vHour As Integer = 3600
 
-        Dim detail As String
         If startTime = endTime Then
             totalTime = "0:00:00"
             Return totalTime
         End If
 
-        detail = DateDiff("s", startTime, endTime)
-        Hour = DateDiff("s", startTime, endTime) \ vHour
-        Minute = (DateDiff("s", startTime, endTime) - (Hour * vHour)) \ vMinute
-        Second = DateDiff("s", startTime, endTime) - (Hour * vHour) - (Minute * vMinute)
         Select Case showTime
             Case ShowTime.Hour
                 totalTime = CStr(DateDiff("s", startTime, endTime) \ vHour)
