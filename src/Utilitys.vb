@@ -1032,7 +1032,7 @@ Public Class Utilitys
 
                 Dim pack As Integer = 10240
                 '' Read the 10240 Bytes form the file  
-                Dim sleep As Integer = CInt(Math.Floor(CDbl(1000 * pack \ _speed))) + 1
+                Dim sleep As Integer = CInt(1000 * pack \ _speed) + 1
                 If Not _Request.Headers("Range") Is Nothing Then
                     '' If the Request Headers contain Range parameter.  
                     _Response.StatusCode = 206
@@ -1054,7 +1054,7 @@ Public Class Utilitys
                                     HttpUtility.UrlEncode(_fileName, Encoding.UTF8))
                 br.BaseStream.Seek(startBytes, SeekOrigin.Begin)
 
-                Dim maxCount As Integer = CInt(Math.Floor(CDbl((fileLength - startBytes) \ pack))) + 1
+                Dim maxCount As Integer = CInt((fileLength - startBytes) \ pack) + 1
                 For i As Integer = 0 To maxCount - 1
                     If _Response.IsClientConnected Then
                         _Response.BinaryWrite(br.ReadBytes(pack))
