@@ -535,8 +535,8 @@ Public Class Utilitys
     ''' <param name="SelHour">Select Hour</param>
     ''' <param name="SelMinute">Select Minute</param>
     ''' <param name="VisibleValue">Identify the dropdownlist enabled or disabled</param>
-    ''' <param name="ShowHHValue">Identify the Day value to show/hide</param>
-    ''' <param name="ShowMMValue">Identify the Month value to show/hide</param>
+    ''' <param name="ShowHHValue">Identify the Hour value to show/hide</param>
+    ''' <param name="ShowMMValue">Identify the Minute value to show/hide</param>
     ''' <returns>String DropDownList HTML</returns>
     ''' <remarks></remarks>
     Public Shared Function ShowDropDownListTime(FormNameParam As String, LangIDValue As Integer, _
@@ -617,8 +617,8 @@ Public Class Utilitys
     ''' <param name="CSSClass">Identify CSS Class</param>
     ''' <param name="SelMinute">Select Minute</param>
     ''' <param name="VisibleValue">Identify the dropdownlist enabled or disabled</param>
-    ''' <param name="ShowHHValue">Identify the Day value to show/hide</param>
-    ''' <param name="ShowMMValue">Identify the Month value to show/hide</param>
+    ''' <param name="ShowHHValue">Identify the Hour value to show/hide</param>
+    ''' <param name="ShowMMValue">Identify the Minute value to show/hide</param>
     ''' <returns>String DropDownList HTML</returns>
     ''' <remarks></remarks>
     Public Shared Function ShowDropDownListTime(FormNameParam As String, CSSClass As String, LangIDValue As Integer, _
@@ -1007,7 +1007,7 @@ Public Class Utilitys
     End Function
 
     ''' <summary>
-    ''' Create Log Error File
+    ''' Download File
     ''' </summary>
     ''' <param name="_Request">Identify the HttpRequest</param>
     ''' <param name="_Response">Identify the HttpResponse</param>
@@ -1090,7 +1090,7 @@ Public Class Utilitys
 
 
     ''' <summary>
-    ''' Repeatdirection type for DropDownList and RadioButtonList
+    ''' Repeatdirection type for RadioButtonList and CheckBoxList
     ''' </summary>
     ''' <remarks></remarks>
     Enum RepeatDirection
