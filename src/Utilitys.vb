@@ -1042,12 +1042,10 @@ Public Class Utilitys
                     Else
                         startBytes = Convert.ToInt64(range(1))
                     End If
-                End If
-                _Response.AddHeader("Content-Length", (fileLength - startBytes).ToString())
-                If Not _Request.Headers("Range") Is Nothing Then
                     _Response.AddHeader("Content-Range", String.Format(" bytes {0}-{1}/{2}", startBytes, _
                                                                        fileLength - 1, fileLength))
                 End If
+                _Response.AddHeader("Content-Length", (fileLength - startBytes).ToString())
                 _Response.AddHeader("Connection", "Keep-Alive")
                 _Response.ContentType = "application/octet-stream"
                 _Response.AddHeader("Content-Disposition", "attachment;filename=" & _
